@@ -1,0 +1,60 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents ファイルToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ウィンドウWToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTopMost As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents バージョンVToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents バージョンVToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ヘルプHToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents mnuEnd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton3 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripComboBox1 As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripButton4 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents lstDir As System.Windows.Forms.CheckedListBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents cmdDirBkNow As System.Windows.Forms.Button
+    Friend WithEvents cmdSetKo As System.Windows.Forms.Button
+    Friend WithEvents txtKobetuDir As System.Windows.Forms.TextBox
+    Friend WithEvents txtDir As System.Windows.Forms.TextBox
+    Friend WithEvents rdoKobetu As System.Windows.Forms.RadioButton
+    Friend WithEvents cmdSetD As System.Windows.Forms.Button
+    Friend WithEvents txtAllDir As System.Windows.Forms.TextBox
+    Friend WithEvents lblSave As System.Windows.Forms.Label
+    Friend WithEvents rdoAllD As System.Windows.Forms.RadioButton
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents lstFile As System.Windows.Forms.CheckedListBox
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents cmdFileBkNow As System.Windows.Forms.Button
+    Friend WithEvents cmdFBkKo As System.Windows.Forms.Button
+    Friend WithEvents txtFKoSavaPath As System.Windows.Forms.TextBox
+    Friend WithEvents txtFile As System.Windows.Forms.TextBox
+    Friend WithEvents rdoFSavko As System.Windows.Forms.RadioButton
+    Friend WithEvents cmdFBkAll As System.Windows.Forms.Button
+    Friend WithEvents txtFAllSavaPath As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents rdoFSavAll As System.Windows.Forms.RadioButton
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents cmdOEbKNow As System.Windows.Forms.Button
+    Friend WithEvents cmdOutlookBkDir As System.Windows.Forms.Button
+    Friend WithEvents txtOutlookBkDir As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents txtReadPath As System.Windows.Forms.TextBox
+    Friend WithEvents chkLst As System.Windows.Forms.CheckedListBox
+
+End Class
