@@ -453,6 +453,75 @@ Public Class Comm
 
 
     End Function
+#Region " ファイル・フォルダのコピー "
+    ''' ***************************************************************************
+    ''' <summary>ファイルを指定フォルダにコピー</summary>
+    ''' <param name="sSrcFile">コピー元ファイル</param>
+    ''' <param name="sDestDir">コピー先フォルダ（無ければ作成）</param>
+    ''' <param name="sMsg">失敗時にファイル名と理由を返す（成功時はそのまま）</param>
+    ''' <param name="bOverWrite">True:既存ファイルを上書きする</param>
+    ''' ***************************************************************************
+    Public Sub CopyFile(ByVal sSrcFile As String, ByVal sDestDir As String, ByRef sMsg As String, ByVal bOverWrite As Boolean)
+        Try
+            If sDestDir.Substring(sDestDir.Length - 1, 1) <> "\" Then sDestDir = sDestDir & "\"
+            If Directory.Exists(sDestDir) = False Then
+                Directory.CreateDirectory(sDestDir)
+            End If
+
+            File.Copy(sSrcFile, sDestDir & Path.GetFileName(sSrcFile), bOverWrite)
+        Catch ex As Exception
+            sMsg = sSrcFile & " : " & ex.Message
+        End Try
+    End Sub
+
+    ''' ***************************************************************************
+    ''' <summary>フォルダを指定フォルダにコピー</summary>
+    ''' <param name="sSrcDir">コピー元フォルダ</param>
+    ''' <param name="sDestDir">コピー先フォルダ（無ければ作成）</param>
+    ''' <param name="sMsg">コピーできなかったものを1行ずつ追加して返す</param>
+    ''' <param name="iMode">0以外:既存ファイルを上書きする</param>
+    ''' <param name="bSubFolder">True:サブフォルダも対象とする</param>
+    ''' <param name="bAddSrcName">True:コピー先にコピー元フォルダ名のフォルダを作る</param>
+    ''' ***************************************************************************
+    Public Sub CopyDirectory(ByVal sSrcDir As String, ByVal sDestDir As String, ByRef sMsg As String, _
+                             ByVal iMode As Integer, ByVal bSubFolder As Boolean, ByVal bAddSrcName As Boolean)
+        Dim sFile As String
+        Dim sSubDir As String
+        Dim sFileMsg As String
+
+        Try
+            sSrcDir = sSrcDir.TrimEnd("\"c, Path.DirectorySeparatorChar)
+            If sDestDir.Substring(sDestDir.Length - 1, 1) <> "\" Then sDestDir = sDestDir & "\"
+            If bAddSrcName = True Then
+                sDestDir = sDestDir & Path.GetFileName(sSrcDir) & "\"
+            End If
+
+            If Directory.Exists(sSrcDir) = False Then
+                sMsg = sMsg & sSrcDir & " は存在しません" & vbCrLf
+                Exit Try
+            End If
+            Directory.CreateDirectory(sDestDir)
+
+            For Each sFile In Directory.GetFiles(sSrcDir)
+                sFileMsg = ""
+                CopyFile(sFile, sDestDir, sFileMsg, iMode <> 0)
+                If sFileMsg <> "" Then
+                    sMsg = sMsg & sFileMsg & vbCrLf
+                End If
+            Next
+
+            If bSubFolder = True Then
+                For Each sSubDir In Directory.GetDirectories(sSrcDir)
+                    CopyDirectory(sSubDir, sDestDir, sMsg, iMode, True, True)
+                Next
+            End If
+        Catch ex As Exception
+            sMsg = sMsg & sSrcDir & " : " & ex.Message & vbCrLf
+        Finally
+            GC.Collect()
+        End Try
+    End Sub
+#End Region
     ''' ***************************************************************************
     ''' <summary>エラー内容をlogに書き出し</summary>
     ''' <param name="sMsg">MSG</param>

@@ -16,6 +16,7 @@ Module CommModule
 
     Public gsAppPath As String
     Public gsINIFilePath As String
+    Public gschr5C As String = Chr(&H5C)
 
 
     Public clSaveInfoTab1 As New SaveInfo()

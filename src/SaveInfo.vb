@@ -91,7 +91,7 @@ Public Class SaveInfo
     ''' This is the default property, so info(i) returns item i. A bad index throws here, unlike Add
     ''' and Remove.
     ''' </summary>
-    Default Public Property SavaItem(ByVal iCnt As Integer) As String
+    Default Public Property Item(ByVal iCnt As Integer) As String
         Get
             Return CStr(sBackUpItem(iCnt))
         End Get
