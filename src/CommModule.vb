@@ -27,6 +27,12 @@ Module CommModule
     Public clSaveInfoExt As New SaveInfoExt()
     Public clComm As New Comm()
 
+    ''' <summary>
+    ''' Kept open and locked while this copy runs. Under Mono every other copy is named after the
+    ''' runtime (mono-sgen), so the process name check cannot see it; the lock can.
+    ''' </summary>
+    Dim fsRunLock As IO.FileStream
+
     ''' ***************************************************************************
     ''' <summary>メイン処理</summary>
     ''' <history>
@@ -45,6 +51,9 @@ Module CommModule
             If UBound(pc) > 0 Then
                 End
             End If
+            ' 起動中のコピーがロックしていれば Lock が例外となり、Catch で終了する
+            fsRunLock = New IO.FileStream(Application.StartupPath & "\musasi.lock", IO.FileMode.OpenOrCreate)
+            fsRunLock.Lock(0, 1)
 
             Application.DoEvents()
 
