@@ -49,6 +49,7 @@ Public MustInherit Class FormTest
         oForm = Form
         Form.Show()
         Application.DoEvents()
+        Messages.Clear()
     End Sub
 
     Protected Sub Answer(ByVal ParamArray results() As DialogResult)
@@ -122,9 +123,9 @@ Public MustInherit Class FormTest
     End Sub
 
     ''' <summary>The one stamped folder a backup made under dest, checked against its name pattern.</summary>
-    Protected Function Stamped(ByVal dest As String, ByVal prefix As String) As String
+    Protected Function Stamped(ByVal dest As String, ByVal prefix As String, Optional ByVal stamp As String = "\d{8} \d{6}") As String
         Dim found = Directory.GetDirectories(dest, prefix & "*").Single()
-        Assert.Matches("^" & prefix & "\d{8} \d{6}$", Path.GetFileName(found))
+        Assert.Matches("^" & prefix & stamp & "$", Path.GetFileName(found))
         Return found
     End Function
 

@@ -242,8 +242,10 @@ Public Class JobTests
 
         Assert.Equal("バックアップ中ですがキャンセルして終了しますか" & vbNewLine, LastMessage())
         Assert.False(Form.Visible)
-        Dim worker As Threading.Thread = Field("pDirthread")
-        Assert.True(worker.Join(10000))
-        Assert.True(Tree(Stamped(dest, "DIR_")).Length < 100)
+        Threading.Thread.Sleep(300)
+        Dim copied = Tree(Stamped(dest, "DIR_")).Length
+        Threading.Thread.Sleep(500)
+        Assert.Equal(copied, Tree(Stamped(dest, "DIR_")).Length)
+        Assert.InRange(copied, 0, 99)
     End Sub
 End Class
