@@ -23,10 +23,7 @@ Public MustInherit Class FormTest
     Protected Sub New()
         Directory.CreateDirectory(Work)
         File.Delete(IniPath)
-        clSaveInfoTab1 = New SaveInfo()
-        clSaveInfoTab2 = New SaveInfo()
-        clSaveInfoTab4 = New SaveInfo()
-        clSaveInfoTab5 = New IESaveInfo()
+        NewHolders()
         Answerer.Start()
     End Sub
 
@@ -41,15 +38,20 @@ Public MustInherit Class FormTest
     ''' <summary>Form1 shown as Sub Main shows it, so Form1_Load runs; the holders start fresh.</summary>
     Protected Sub Start()
         If Form IsNot Nothing Then Form.Dispose()
-        clSaveInfoTab1 = New SaveInfo()
-        clSaveInfoTab2 = New SaveInfo()
-        clSaveInfoTab4 = New SaveInfo()
-        clSaveInfoTab5 = New IESaveInfo()
+        NewHolders()
         Form = New Form1()
         oForm = Form
         Form.Show()
         Application.DoEvents()
         Messages.Clear()
+    End Sub
+
+    ''' <summary>The CommModule holders live as long as the process: each test and each start begins with fresh ones.</summary>
+    Private Sub NewHolders()
+        clSaveInfoTab1 = New SaveInfo()
+        clSaveInfoTab2 = New SaveInfo()
+        clSaveInfoTab4 = New SaveInfo()
+        clSaveInfoTab5 = New IESaveInfo()
     End Sub
 
     Protected Sub Answer(ByVal ParamArray results() As DialogResult)
