@@ -140,6 +140,7 @@ Public Class Comm
                             ' choice.
                             rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Path & "\" & Keys(Keys.Length - 1))
                             RootPath = rk.GetValue("Store Root", "").ToString()
+                            rk.Close()
 
                             'RootPath は環境変数　%Username% を含む
                             Values = Split(RootPath, "%")
@@ -230,6 +231,7 @@ Public Class Comm
                             For Index = 0 To Keys.Length - 1
                                 rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Path & "\" & Keys(Index))
                                 RootPath = CStr(rk.GetValue("Store Root", ""))
+                                rk.Close()
 
 
                                 'RootPath は環境変数　%Username% を含む
@@ -332,6 +334,7 @@ Public Class Comm
                             For Index = 0 To Keys.Length - 1
                                 rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Path & "\" & Keys(Index))
                                 RootPath = CStr(rk.GetValue("Store Root", ""))
+                                rk.Close()
 
                                 'RootPath は環境変数　%Username% を含む
                                 Values = Split(RootPath, "%")
@@ -554,7 +557,8 @@ Public Class Comm
             If FileWork.FilOpen(File_Access.FILE_MODE_READ) = True Then
                 Do
                     If FileWork.FileRead(sSTR, iEof) = False Then
-                        ' If reading fails partway, the sub leaves here and sMsg is not written.
+                        ' If reading fails partway, the log is closed and sMsg is not written.
+                        FileWork.FilClose()
                         Exit Sub
                     End If
 

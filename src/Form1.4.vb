@@ -224,6 +224,14 @@ Partial Public Class Form1
             '*****************************************
             '* Tab5 IE   情報取得
             '*****************************************
+            sData = clComm.GetIniData("BK5", "BK_MODE")
+
+            If sData = "1" OrElse sData = "NON" Then
+                clSaveInfoTab5.Mode = 1
+            Else
+                clSaveInfoTab5.Mode = 2
+            End If
+
             sData = clComm.GetIniData("BK5", "BK_DIR")
 
             If Not sData = "NON" Then
@@ -790,7 +798,7 @@ Partial Public Class Form1
             clComm.CopyDirectory(sFavPath, sSavePath, sErr, 1, True, False)
             '2020/05/10 ADD STR
             If sErr = "" Then
-                lblFavStatus.Text = Format(Now, "yyyy/MM/dd hh:mm:ss") & "   完了しました。"
+                lblFavStatus.Text = Format(Now, "yyyy/MM/dd HH:mm:ss") & "   完了しました。"
             Else
                 MessageBox.Show(sErr, "Life シリーズ 武蔵", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If

@@ -227,7 +227,7 @@ Partial Public Class Form1
             If sMsg = "" Then
                 ' [メール]
                 ' バックアップが完了しました。
-                lblMailStatus.Text = Format(Now, "yyyy/MM/dd hh:mm:ss") & "   完了しました。"
+                lblMailStatus.Text = Format(Now, "yyyy/MM/dd HH:mm:ss") & "   完了しました。"
             Else
                 MessageBox.Show(sMsg, "Life シリーズ 武蔵", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
@@ -493,9 +493,9 @@ Partial Public Class Form1
                 Else
                     sDrives = Directory.GetLogicalDrives()
                     For Each sDrive In sDrives
-                        ' GetLogicalDrives returns roots in the form "C:\". The comparison is
-                        ' exact and case-sensitive, so only that exact form is checked.
-                        If pstrDir = sDrive Then
+                        ' GetLogicalDrives returns roots in the form "C:\". The comparison
+                        ' ignores case and a trailing "\", so "c:" matches it too.
+                        If StrComp(pstrDir.TrimEnd("\"c), sDrive.TrimEnd("\"c), CompareMethod.Text) = 0 Then
                             Select Case clComm.GetDriveTypeEx(sDrive)
                                 Case Comm.DriveType.Fixed
                                     MessageBox.Show("膨大なファイル数が予測されるため、設定を変更して下さい。", "Life シリーズ 武蔵", MessageBoxButtons.OK, MessageBoxIcon.Warning)

@@ -167,7 +167,7 @@ Public Class SaveInfoExt
     End Sub
     Public Sub Ext_Add(ByVal sExt As String)
         Try
-            arrExt.Add("")
+            arrExt.Add(sExt)
         Catch ex As Exception
         End Try
     End Sub

@@ -187,6 +187,7 @@ Public Class JobTests
         clSaveInfoTab2.SavaPathAll = dest
         Form.rdoOutlookSel.Checked = True
         clSaveInfoTab5.SavaPathAll = dest
+        clSaveInfoTab5.Mode = 2
 
         Answer(DialogResult.Yes)
         Form.ToolStripButton4.PerformClick()
@@ -203,6 +204,7 @@ Public Class JobTests
         Assert.Equal(dest & "\", Form.txtFAllSavaPath.Text)
         Assert.True(Form.rdoOutlookSel.Checked)
         Assert.Equal(dest & "\", Form.txtIeBkDir.Text)
+        Assert.False(Form.chkIeBk.Checked)
     End Sub
 
     <Fact>
