@@ -555,7 +555,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub GetOutlokkInfo()
+    Private Sub GetOutlookInfo()
         Dim sData As String = ""
         Dim sPath As String = ""
         Dim sFil() As String = Nothing

@@ -190,7 +190,7 @@ Partial Public Class Form1
     ''' is CheckState.Checked, and Indeterminate counts as unchecked. The stored check is updated
     ''' even while loading.
     ''' </summary>
-    Private Sub lstDir_ItemCheck1(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles lstDir.ItemCheck
+    Private Sub lstDir_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles lstDir.ItemCheck
         If Me.pbLoadFlg = True Then
             Me.pbEditTab1 = True : Me.TabControl1.TabPages(0).Text = "フォルダ指定バックアップ *"
         End If
@@ -625,7 +625,7 @@ Partial Public Class Form1
     ''' code does not mark the tab. Mode 1 means favorites are backed up and Mode 2 means they are
     ''' not.
     ''' </summary>
-    Private Sub chkIeBk_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkIeBk.Click
+    Private Sub chkIeBk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkIeBk.Click
         If Me.pbEditTab5 = False Then
             If clSaveInfoTab5.Mode = 1 Then
                 If Me.chkIeBk.Checked = False Then

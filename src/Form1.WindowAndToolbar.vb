@@ -43,7 +43,7 @@ Partial Public Class Form1
         SetControlData()
 
         'Outlookの情報を取得
-        GetOutlokkInfo()
+        GetOutlookInfo()
 
         'コントロール操作可能
         pbLoadFlg = True
