@@ -293,7 +293,7 @@ Partial Public Class Form1
 
             ' Mode 1 means every item goes to one shared target, which must exist now. Any other
             ' mode uses each item's own target, and those are not checked here.
-            If clSaveInfoTab1.Mode = 1 Then
+            If clSaveInfoTab1.Mode = SaveInfo.MODE_ALL Then
                 If clSaveInfoTab1.SavaPathAll = "" Then
                     MessageBox.Show("保存先が指定されていません。", "Life シリーズ 武蔵", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Exit Try
@@ -377,7 +377,7 @@ Partial Public Class Form1
             ' stamp plus "\".
             sDate = Format(Now, "yyyyMMdd HHmmss")
 
-            If clSaveInfoTab1.Mode = 1 Then
+            If clSaveInfoTab1.Mode = SaveInfo.MODE_ALL Then
                 ' ◆全て同じ保存先にバックアップ
                 sSavePath = clSaveInfoTab1.SavaPathAll
                 If sSavePath.Substring(sSavePath.Length - 1, 1) <> "\" Then sSavePath = sSavePath & "\"

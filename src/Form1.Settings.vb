@@ -90,9 +90,9 @@ Partial Public Class Form1
             ' A missing BK_MODE falls into mode 1, so a fresh INI starts in mode 1; every value
             ' other than "1" gives mode 2.
             If sData = "1" OrElse sData = "NON" Then
-                clSaveInfoTab1.Mode = 1
+                clSaveInfoTab1.Mode = SaveInfo.MODE_ALL
             Else
-                clSaveInfoTab1.Mode = 2
+                clSaveInfoTab1.Mode = SaveInfo.MODE_ITEM
             End If
 
             '*****************************************
@@ -163,9 +163,9 @@ Partial Public Class Form1
             ''個別フォルダモードの場合、すべてはnullになる　それ以外は""
             ''*****************************************
             If sData = "1" OrElse sData = "NON" Then
-                clSaveInfoTab2.Mode = 1
+                clSaveInfoTab2.Mode = SaveInfo.MODE_ALL
             Else
-                clSaveInfoTab2.Mode = 2
+                clSaveInfoTab2.Mode = SaveInfo.MODE_ITEM
             End If
 
             '*****************************************
@@ -179,9 +179,9 @@ Partial Public Class Form1
             ''個別フォルダモードの場合、すべてはnullになる　それ以外は""
             ''*****************************************
             If sData = "1" OrElse sData = "NON" Then
-                clSaveInfoTab4.Mode = 1
+                clSaveInfoTab4.Mode = SaveInfo.MODE_ALL
             Else
-                clSaveInfoTab4.Mode = 2
+                clSaveInfoTab4.Mode = SaveInfo.MODE_ITEM
             End If
 
             ''　保存先ディレクトリ取得
@@ -227,9 +227,9 @@ Partial Public Class Form1
             sData = clComm.GetIniData("BK5", "BK_MODE")
 
             If sData = "1" OrElse sData = "NON" Then
-                clSaveInfoTab5.Mode = 1
+                clSaveInfoTab5.Mode = IESaveInfo.MODE_SAVE
             Else
-                clSaveInfoTab5.Mode = 2
+                clSaveInfoTab5.Mode = IESaveInfo.MODE_NOSAVE
             End If
 
             sData = clComm.GetIniData("BK5", "BK_DIR")
@@ -282,7 +282,7 @@ Partial Public Class Form1
 
         ' Mode 1, also the default when BK_MODE is missing, selects rdoAllD here; for the mail tab
         ' it selects rdoFSavAll.
-        If clSaveInfoTab1.Mode = 1 Then
+        If clSaveInfoTab1.Mode = SaveInfo.MODE_ALL Then
             rdoAllD.Checked = True
         Else
             rdoKobetu.Checked = True
@@ -305,14 +305,14 @@ Partial Public Class Form1
             txtFAllSavaPath.Text = clSaveInfoTab2.SavaPathAll
         End If
 
-        If clSaveInfoTab2.Mode = 1 Then
+        If clSaveInfoTab2.Mode = SaveInfo.MODE_ALL Then
             rdoFSavAll.Checked = True
         Else
             rdoFSavko.Checked = True
         End If
 
         ' Mode 1 checks the IE backup box; any other value clears it.
-        If clSaveInfoTab5.Mode = 1 Then
+        If clSaveInfoTab5.Mode = IESaveInfo.MODE_SAVE Then
             chkIeBk.Checked = True
         Else
             chkIeBk.Checked = False
@@ -568,7 +568,7 @@ Partial Public Class Form1
 
         Try
             ' Mode 1 selects rdoOutlookAll; any other value selects rdoOutlookSel.
-            If clSaveInfoTab4.Mode = 1 Then
+            If clSaveInfoTab4.Mode = SaveInfo.MODE_ALL Then
                 rdoOutlookAll.Checked = True
             Else
                 rdoOutlookSel.Checked = True

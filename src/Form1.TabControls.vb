@@ -106,7 +106,7 @@ Partial Public Class Form1
     Private Sub rdoAllD_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoAllD.CheckedChanged
         If Me.pbLoadFlg = True Then
             If Me.pbEditTab1 = False Then
-                If clSaveInfoTab1.Mode = 2 Then
+                If clSaveInfoTab1.Mode = SaveInfo.MODE_ITEM Then
                     ' This handler is attached to rdoAllD but reads rdoKobetu, which relies on the
                     ' two being in the same radio group.
                     If Me.rdoKobetu.Checked = False Then
@@ -123,11 +123,11 @@ Partial Public Class Form1
         If Me.rdoKobetu.Checked = True Then
             Me.cmdSetD.Enabled = False
             Me.cmdSetKo.Enabled = True
-            clSaveInfoTab1.Mode = 2
+            clSaveInfoTab1.Mode = SaveInfo.MODE_ITEM
         Else
             Me.cmdSetD.Enabled = True
             Me.cmdSetKo.Enabled = False
-            clSaveInfoTab1.Mode = 1
+            clSaveInfoTab1.Mode = SaveInfo.MODE_ALL
         End If
 
     End Sub
@@ -186,16 +186,15 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' ItemCheck fires before the box changes, so the new state comes from e.NewValue. The value 1
-    ''' is CheckState.Checked, and Indeterminate counts as unchecked. The stored check is updated
-    ''' even while loading.
+    ''' ItemCheck fires before the box changes, so the new state comes from e.NewValue, and
+    ''' Indeterminate counts as unchecked. The stored check is updated even while loading.
     ''' </summary>
     Private Sub lstDir_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles lstDir.ItemCheck
         If Me.pbLoadFlg = True Then
             Me.pbEditTab1 = True : Me.TabControl1.TabPages(0).Text = "フォルダ指定バックアップ *"
         End If
 
-        If e.NewValue = 1 Then
+        If e.NewValue = CheckState.Checked Then
             clSaveInfoTab1.ItemChk(e.Index) = True
         Else
             clSaveInfoTab1.ItemChk(e.Index) = False
@@ -362,7 +361,7 @@ Partial Public Class Form1
     Private Sub rdoFSavAll_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoFSavAll.CheckedChanged
         If Me.pbLoadFlg = True Then
             If Me.pbEditTab2 = False Then
-                If clSaveInfoTab2.Mode = 1 Then
+                If clSaveInfoTab2.Mode = SaveInfo.MODE_ALL Then
                     If Me.rdoFSavAll.Checked = False Then
                         Me.pbEditTab2 = True : Me.TabControl1.TabPages(1).Text = "ファイル指定バックアップ *"
                     End If
@@ -377,11 +376,11 @@ Partial Public Class Form1
         If Me.rdoFSavAll.Checked = True Then
             Me.cmdFBkAll.Enabled = True
             Me.cmdFBkKo.Enabled = False
-            clSaveInfoTab2.Mode = 1
+            clSaveInfoTab2.Mode = SaveInfo.MODE_ALL
         Else
             Me.cmdFBkAll.Enabled = False
             Me.cmdFBkKo.Enabled = True
-            clSaveInfoTab2.Mode = 2
+            clSaveInfoTab2.Mode = SaveInfo.MODE_ITEM
         End If
     End Sub
 
@@ -444,7 +443,7 @@ Partial Public Class Form1
     Private Sub lstFile_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles lstFile.ItemCheck
         If Me.pbLoadFlg = True Then
             Me.pbEditTab2 = True : Me.TabControl1.TabPages(1).Text = "ファイル指定バックアップ *"
-            If e.NewValue = 1 Then
+            If e.NewValue = CheckState.Checked Then
                 clSaveInfoTab2.ItemChk(e.Index) = True
             Else
                 clSaveInfoTab2.ItemChk(e.Index) = False
@@ -515,7 +514,7 @@ Partial Public Class Form1
         Try
             If Me.pbLoadFlg = True Then
                 Me.pbEditTab4 = True : Me.TabControl1.TabPages(2).Text = "Outlook Expressバックアップ *"
-                If e.NewValue <> 1 Then
+                If e.NewValue <> CheckState.Checked Then
                     For i = 0 To clSaveInfoTab4.Count
                         ' When Exit For runs, i holds the index of the match, and that index is
                         ' removed below.
@@ -544,7 +543,7 @@ Partial Public Class Form1
     Private Sub rdoOutlookAll_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoOutlookAll.CheckedChanged
         '既存の変数を使うとバグっぽい挙動なので…
         If Me.pbEditTab4 = False Then
-            If clSaveInfoTab4.Mode = 1 Then
+            If clSaveInfoTab4.Mode = SaveInfo.MODE_ALL Then
                 If Me.rdoOutlookAll.Checked = False Then
                     Me.pbEditTab4 = True : Me.TabControl1.TabPages(2).Text = "Outlook Expressバックアップ *"
                 End If
@@ -558,9 +557,9 @@ Partial Public Class Form1
         End If
 
         If Me.rdoOutlookAll.Checked Then
-            clSaveInfoTab4.Mode = 1
+            clSaveInfoTab4.Mode = SaveInfo.MODE_ALL
         Else
-            clSaveInfoTab4.Mode = 2
+            clSaveInfoTab4.Mode = SaveInfo.MODE_ITEM
         End If
 
     End Sub
@@ -627,7 +626,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub chkIeBk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkIeBk.Click
         If Me.pbEditTab5 = False Then
-            If clSaveInfoTab5.Mode = 1 Then
+            If clSaveInfoTab5.Mode = IESaveInfo.MODE_SAVE Then
                 If Me.chkIeBk.Checked = False Then
                     Me.pbEditTab5 = True : Me.TabControl1.TabPages(3).Text = "IEお気に入りバックアップ *"
                 End If
@@ -639,9 +638,9 @@ Partial Public Class Form1
         End If
 
         If Me.chkIeBk.Checked = True Then
-            clSaveInfoTab5.Mode = 1
+            clSaveInfoTab5.Mode = IESaveInfo.MODE_SAVE
         Else
-            clSaveInfoTab5.Mode = 2
+            clSaveInfoTab5.Mode = IESaveInfo.MODE_NOSAVE
         End If
     End Sub
 

@@ -112,7 +112,7 @@ Public Class JobTests
         Assert.False(clSaveInfoTab2.ItemChk(1))
 
         Form.rdoFSavko.Checked = True
-        Assert.Equal(2, clSaveInfoTab2.Mode)
+        Assert.Equal(SaveInfo.MODE_ITEM, clSaveInfoTab2.Mode)
         Assert.True(Form.cmdFBkKo.Enabled)
         Assert.False(Form.cmdFBkAll.Enabled)
 
@@ -187,7 +187,7 @@ Public Class JobTests
         clSaveInfoTab2.SavaPathAll = dest
         Form.rdoOutlookSel.Checked = True
         clSaveInfoTab5.SavaPathAll = dest
-        clSaveInfoTab5.Mode = 2
+        clSaveInfoTab5.Mode = IESaveInfo.MODE_NOSAVE
 
         Answer(DialogResult.Yes)
         Form.ToolStripButton4.PerformClick()
