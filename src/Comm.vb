@@ -59,7 +59,7 @@ Public Class Comm
 
         Try
             'Internet Expolerのお気に入りのパスを求める
-            sWork = Environment.GetFolderPath(Environment.SpecialFolder.Favorites).ToString()
+            sWork = Environment.GetFolderPath(Environment.SpecialFolder.Favorites)
 
             'ディレクトリが存在するかをチェック
             If System.IO.Directory.Exists(sWork) = True Then

@@ -89,7 +89,7 @@ Public Class File_Access
         Dim lRet As Boolean = False
 
         Try
-            ReadData = CStr(StReader.ReadLine())
+            ReadData = StReader.ReadLine()
             If ReadData Is Nothing Then
                 lRet = True
                 iEofFlg = 1

@@ -526,7 +526,6 @@ Partial Public Class Form1
             MessageBox.Show(ex.Message, "Life シリーズ 武蔵", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             sDrives = Nothing
-            sDrives = Nothing
             GC.Collect()
         End Try
 

@@ -5,12 +5,10 @@ Partial Public Class Form1
         Dim sData As String = Nothing
         Dim iLoopCnt As Integer = 0
         Dim sSec2 As String = Nothing
-        Dim iLoopCnt2 As Integer = Nothing
         Dim iBkNum As Integer = 0
         Dim sDir As String = ""
         Dim bCk As Boolean = False
         Dim sCk As String = ""
-        Dim sRet As String = ""
         Dim bSubFldCk As Boolean = False
 
         Try
@@ -378,7 +376,7 @@ Partial Public Class Form1
                 ''チェック状態
                 sSec = "CK_" & Format(iLoopCnt, "0000")
                 ' Written as "1" or "0" so the reader's sCk = "1" test restores the same flag.
-                bRet = clComm.SetIniString("BK1", sSec, GetChkConditionNumber(clSaveInfoTab1.ItemChk((iLoopCnt - 1))))
+                bRet = clComm.SetIniString("BK1", sSec, GetChkConditionNumber(clSaveInfoTab1.ItemChk(iLoopCnt - 1)))
                 If Not bRet Then
                     MessageBox.Show("設定の保存に失敗しました。", "Life シリーズ 武蔵", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Exit Sub
@@ -441,7 +439,7 @@ Partial Public Class Form1
                 sSec = "BK_" & Format(iLoopCnt, "0000")
                 ' Same key layout as BK1 but without SB_, matching the reader, which passes False
                 ' for the subfolder flag.
-                bRet = clComm.SetIniString("BK2", sSec, clSaveInfoTab2.Item((iLoopCnt - 1)))
+                bRet = clComm.SetIniString("BK2", sSec, clSaveInfoTab2.Item(iLoopCnt - 1))
                 If Not bRet Then
                     MessageBox.Show("設定の保存に失敗しました。", "Life シリーズ 武蔵", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Exit Sub
@@ -449,7 +447,7 @@ Partial Public Class Form1
 
                 ''保存先ディレクトリ
                 sSec = "BS_" & Format(iLoopCnt, "0000")
-                bRet = clComm.SetIniString("BK2", sSec, clSaveInfoTab2.ItemSavaPath((iLoopCnt - 1)))
+                bRet = clComm.SetIniString("BK2", sSec, clSaveInfoTab2.ItemSavaPath(iLoopCnt - 1))
                 If Not bRet Then
                     MessageBox.Show("設定の保存に失敗しました。", "Life シリーズ 武蔵", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Exit Sub
@@ -508,7 +506,7 @@ Partial Public Class Form1
 
             For iLoopCnt = 1 To clSaveInfoTab4.Count
                 sSec = "BK_" & Format(iLoopCnt, "0000")
-                bRet = clComm.SetIniString("BK4", sSec, clSaveInfoTab4.Item((iLoopCnt - 1)))
+                bRet = clComm.SetIniString("BK4", sSec, clSaveInfoTab4.Item(iLoopCnt - 1))
                 If Not bRet Then
                     MessageBox.Show("設定の保存に失敗しました。", "Life シリーズ 武蔵", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Exit Sub
@@ -556,7 +554,6 @@ Partial Public Class Form1
     End Sub
 
     Private Sub GetOutlookInfo()
-        Dim sData As String = ""
         Dim sPath As String = ""
         Dim sFil() As String = Nothing
         Dim sFilePath As String = ""
@@ -592,8 +589,7 @@ Partial Public Class Form1
                 ReDim bChecker(clSaveInfoTab4.Count - 1)
             End If
 
-            For Each a_sFil In sFil
-                sFilePath = a_sFil
+            For Each sFilePath In sFil
                 ' GetExtension keeps the dot, so the test below compares against ".DBX";
                 ' upper-casing accepts the extension in any case.
                 sExt = System.IO.Path.GetExtension(sFilePath)
@@ -761,7 +757,6 @@ Partial Public Class Form1
     Private Sub IEBackUp()
         Dim sFavPath As String = ""
         Dim sSavePath As String = ""
-        Dim sSavePathFull As String = ""
         Dim sErr As String = ""
 
         Try
