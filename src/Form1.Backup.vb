@@ -124,9 +124,8 @@ Partial Public Class Form1
                             ' space, unlike the shared-target branch.
                             sSavePath = sSavePath & "File_" & Format(Now, "yyyyMMddHHmmss") & "\"
                             sMsg = ""
-                            ' This copy has no per-item Try. An exception here leaves both loops
-                            ' and is reported once by the outer handler at level 3, and the
-                            ' remaining items are not copied.
+                            ' This copy has no per-item Try. CopyFile returns a failure in sMsg
+                            ' instead of throwing, so the remaining items are still copied.
                             clComm.CopyFile(clSaveInfoTab2(k), sSavePath, sMsg, True)
                             If sMsg <> "" Then
                                 sErrMsg = sErrMsg & sMsg & vbCrLf

@@ -143,7 +143,7 @@ Partial Public Class Form1
                         bCk = False
                     End If
 
-                    ' Mail entries carry no SB_ key, so their subfolder flag is always False.
+                    ' File entries carry no SB_ key, so their subfolder flag is always False.
                     clSaveInfoTab2.Add(sDir, sData, bCk, False)
                 End If
 
@@ -278,7 +278,7 @@ Partial Public Class Form1
         End If
 
 
-        ' Mode 1, also the default when BK_MODE is missing, selects rdoAllD here; for the mail tab
+        ' Mode 1, also the default when BK_MODE is missing, selects rdoAllD here; for the file tab
         ' it selects rdoFSavAll.
         If clSaveInfoTab1.Mode = SaveInfo.MODE_ALL Then
             rdoAllD.Checked = True
